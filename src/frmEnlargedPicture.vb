@@ -1,7 +1,6 @@
 Imports System.Drawing.Drawing2D
 Public Class frmEnlargedPicture
 
-    Public Declare Function GetAsyncKeyState Lib "user32" (ByVal vkey As Long) As Integer
     ''' <summary>
     ''' Raised after an evaluation that found new colours.
     ''' </summary>

@@ -169,6 +169,13 @@ Module mColors
         Return (lBWMatch << 7) + (lRightTriadMatch << 6) + (lLeftTriadMatch << 5) + (lComplementMatch << 2)
     End Function
 
+    ''' <summary>
+    ''' Bit 7: a grey and a colour whose lightness, their grey level, lies within 0.1 of each other.
+    ''' </summary>
+    Friend Function gBWmatch(ByVal FirstHSL As HSLtype, ByVal SecondHSL As HSLtype) As Boolean
+        Return Math.Abs(FirstHSL.L - SecondHSL.L) <= 0.1
+    End Function
+
     Friend Function GbIsGray(ByVal color1 As Color, ByVal dGrayReference As Double) As Boolean
         Dim bGray As Boolean
         Dim myHSL As HSLtype
