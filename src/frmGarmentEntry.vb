@@ -642,7 +642,7 @@ Public Class frmGarmentEntry
         End If
         ' The relative paths resolve against the process's current directory, not the executable's
         ' folder.
-        DrawingBitmap.Save(".\exports\" & guid.ToString & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+        DrawingBitmap.Save("./exports/" & guid.ToString & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
 
         newstream.Close()
         System.GC.Collect()

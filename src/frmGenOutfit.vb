@@ -1161,8 +1161,8 @@ Public Class frmGenOutfit
             sFileName = Dir(FBDProcessDir.SelectedPath + "\*", FileAttribute.Normal)
             While sFileName <> ""
                 Try
-                    pb2.Image = System.Drawing.Bitmap.FromFile(FBDProcessDir.SelectedPath & "\" & sFileName)
-                    drs = CType(GobjGarments.garment.Select("pictureLocation = '" & FBDProcessDir.SelectedPath & "\" & sFileName & "'"), garments.garmentRow())
+                    pb2.Image = System.Drawing.Bitmap.FromFile(FBDProcessDir.SelectedPath & IO.Path.DirectorySeparatorChar & sFileName)
+                    drs = CType(GobjGarments.garment.Select("pictureLocation = '" & FBDProcessDir.SelectedPath & IO.Path.DirectorySeparatorChar & sFileName & "'"), garments.garmentRow())
                     ' The stored path is the duplicate test; the same picture at another path is
                     ' imported again.
                     If drs.Length = 0 Then
@@ -1174,7 +1174,7 @@ Public Class frmGenOutfit
                         If drsImported.Length > 0 Then
                             With drsImported(0)
                                 GobjGarments.garment.AddgarmentRow(id.ToString, sLocalOwner, .category, .pattern, .brand, .cleanInstructions, _
-                                                                   FBDProcessDir.SelectedPath & "\" & sFileName, "", "", .purchaseLocation, Today.ToString, _
+                                                                   FBDProcessDir.SelectedPath & IO.Path.DirectorySeparatorChar & sFileName, "", "", .purchaseLocation, Today.ToString, _
                                                                    .size, .FabricType)
                                 ' Need to move the color information!
                                 drs2 = MyGarmentsLocal.ColorSelectionBox.Select("GarmentId = '" & .id & "'")
@@ -1190,9 +1190,9 @@ Public Class frmGenOutfit
                                     GobjGarments.ColorSelectionBox.AddColorSelectionBoxRow(NewVerifyItem)
                                 Next
                             End With
-                            gEvaluateColors(True, CType(Bitmap.FromFile(FBDProcessDir.SelectedPath & "\" & sFileName), Bitmap), True, id.ToString)
+                            gEvaluateColors(True, CType(Bitmap.FromFile(FBDProcessDir.SelectedPath & IO.Path.DirectorySeparatorChar & sFileName), Bitmap), True, id.ToString)
                         Else
-                            GobjGarments.garment.AddgarmentRow(id.ToString, "None", "None", "None", "None", "None", FBDProcessDir.SelectedPath & "\" & sFileName, "", "", "", "", "", "")
+                            GobjGarments.garment.AddgarmentRow(id.ToString, "None", "None", "None", "None", "None", FBDProcessDir.SelectedPath & IO.Path.DirectorySeparatorChar & sFileName, "", "", "", "", "", "")
                         End If
                     Else ' They chose to import something already in database
                         MsgBox("This item seems to already be Imported, so it will be skipped")
