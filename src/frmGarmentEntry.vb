@@ -33,11 +33,11 @@ Public Class frmGarmentEntry
             Dim Position As Integer
 
             oBindingManager = Me.BindingContext.Item(objGarments, "garment")
-            ' The target is chosen before removal, preferring the previous row or the next one
-            ' when on the first row.
+            ' The target is chosen before removal, preferring the previous row or, on the first
+            ' row, the next one, which takes the first place once the row is removed.
             Position = oBindingManager.Position - 1
             If Position < 0 Then
-                Position = oBindingManager.Position + 1
+                Position = oBindingManager.Position
             End If
 
             oBindingManager.RemoveAt(oBindingManager.Position)

@@ -144,15 +144,31 @@ Friend Module Harness
     End Function
 
     ''' <summary>
-    ''' Saves the set as the database and starts the main window on it, as Main does.
+    ''' Saves the set as the database (none: no file) and starts the main window on it, as Main does.
     ''' </summary>
     Friend Function StartMain(ByVal database As garments) As frmGenOutfit
-        database.WriteXml(DatabasePath())
+        If database Is Nothing Then IO.File.Delete(DatabasePath()) Else database.WriteXml(DatabasePath())
+        ' What a test before left open goes, as in a new process.
+        For Each leftover As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If leftover Is GfrmEnlargerdPicture OrElse leftover Is GfrmEditOwners Then leftover.Hide() Else leftover.Dispose()
+        Next
+        GarmentEntryForm = Nothing
+        GCategories.Clear()
         Dim main As New frmGenOutfit()
         main.Show()
         Pump()
         Return main
     End Function
+
+    ''' <summary>
+    ''' Types into a control as a user does: its tab is shown and it has the focus while its text
+    ''' changes.
+    ''' </summary>
+    Friend Sub TypeInto(ByVal target As Control, ByVal text As String)
+        If TypeOf target.Parent Is TabPage Then CType(target.Parent.Parent, TabControl).SelectedTab = CType(target.Parent, TabPage)
+        target.Focus()
+        target.Text = text
+    End Sub
 
     Friend Function RowIds(ByVal row As Panel) As String()
         Return row.Controls.Cast(Of Control).OrderBy(Function(c) c.Left).Select(Function(c) CStr(c.Tag)).ToArray()
