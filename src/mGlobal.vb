@@ -117,7 +117,7 @@ Module mGlobal
         For Each box As garments.ColorSelectionBoxRow In boxes
             Dim region As Rectangle = Rectangle.Intersect(New Rectangle(box.Top, box.Left, box.Heighth, box.Width), New Rectangle(Point.Empty, myBitmap.Size))
             If region.Width > 0 AndAlso region.Height > 0 Then
-                Dim red, green, blue As Long
+                Dim red As Long = 0, green As Long = 0, blue As Long = 0
                 For x As Integer = region.Left To region.Right - 1
                     For y As Integer = region.Top To region.Bottom - 1
                         Dim pixel As Color = myBitmap.GetPixel(x, y)
