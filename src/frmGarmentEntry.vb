@@ -426,6 +426,7 @@ Public Class frmGarmentEntry
                     Me.pbGarmentPicture.Image = System.Drawing.Image.FromFile(FileList(0))
                     ' EndCurrentEdit pushes the new location into the row before the refresh reads
                     ' the Tag binding.
+                    gStoreText(Me, Me.editpictureLocation)
                     Me.BindingContext.Item(objGarments, "garment").EndCurrentEdit()
                     objgarments_PositionChanged()
                     Me.pbGarmentPicture.Visible = True
@@ -445,7 +446,7 @@ Public Class frmGarmentEntry
                     If GarmentObject.garment.Rows.Count > 0 Then
                         gCopyGarmentInfoToForm(Me, GarmentObject)
                     End If
-
+                    gStoreText(Me, Me.editpictureLocation)
                     Me.BindingContext.Item(objGarments, "garment").EndCurrentEdit()
                     objgarments_PositionChanged()
                     Me.pbGarmentPicture.Visible = True

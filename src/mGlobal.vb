@@ -170,6 +170,20 @@ Module mGlobal
             myForm.cboSize.Text = .size
             myForm.cboFabricType.Text = .FabricType
         End With
+        gStoreText(myForm, myForm.cboCategory, myForm.cboPattern, myForm.editbrand, myForm.editcleanInstructions, myForm.cboSize, myForm.cboFabricType)
+    End Sub
+
+    ''' <summary>
+    ''' Stores the text of the editor's controls in its current garment, as .NET's EndCurrentEdit
+    ''' does and Mono's does not (nor does a binding there write from a control never shown).
+    ''' </summary>
+    Friend Sub gStoreText(ByVal myForm As frmGarmentEntry, ByVal ParamArray controls() As Control)
+        Dim current As DataRowView = CType(myForm.BindingContext.Item(myForm.objGarments, "garment").Current, DataRowView)
+        For Each myControl As Control In controls
+            For Each myBinding As Binding In myControl.DataBindings
+                If myBinding.PropertyName.ToLower() = "text" Then current(myBinding.BindingMemberInfo.BindingField) = myControl.Text
+            Next
+        Next
     End Sub
 
     ''' <summary>

@@ -73,6 +73,14 @@ Friend Module Harness
         Return Sub(dialog) FindControls(Of Button)(dialog).First(Function(b) b.Text.Replace("&", "") = text).PerformClick()
     End Function
 
+    ''' <summary>
+    ''' The text of a message box, which Mono's draws itself rather than in a label.
+    ''' </summary>
+    Friend Function MessageText(ByVal box As Form) As String
+        Return String.Join(" ", box.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic) _
+                                .Where(Function(f) f.FieldType Is GetType(String)).Select(Function(f) CStr(f.GetValue(box))))
+    End Function
+
     Friend Function FindControls(Of T As Control)(ByVal parent As Control) As List(Of T)
         Dim found As New List(Of T)
         For Each child As Control In parent.Controls
@@ -131,6 +139,43 @@ Friend Module Harness
                 If right IsNot Nothing Then myGraphics.FillRectangle(New SolidBrush(CType(right, Color)), 320, 0, 320, 480)
             End Using
             myBitmap.Save(path, Imaging.ImageFormat.Png)
+        End Using
+        Return path
+    End Function
+
+    ''' <summary>
+    ''' Writes a 640x480 JPEG whose description tag (270) carries the garment data as Export to File
+    ''' writes it on Windows: the BinaryWriter string sVCL_GUID, then the set's XML.
+    ''' </summary>
+    Friend Function MakeTaggedPicture(ByVal path As String, ByVal color As Color, ByVal garment As garments) As String
+        Dim description As New IO.MemoryStream
+        Dim writer As New IO.BinaryWriter(description)
+        writer.Write(sVCL_GUID)
+        garment.WriteXml(description)
+        writer.Write(CByte(0))
+        Dim plain As New IO.MemoryStream
+        Using myBitmap As New Bitmap(640, 480)
+            Graphics.FromImage(myBitmap).Clear(color)
+            myBitmap.Save(plain, Imaging.ImageFormat.Jpeg)
+        End Using
+        ' An EXIF segment of one little-endian TIFF directory entry, put after the start marker.
+        Dim exif As New IO.MemoryStream
+        Dim exifWriter As New IO.BinaryWriter(exif)
+        exifWriter.Write(Text.Encoding.ASCII.GetBytes("Exif" & ChrW(0) & ChrW(0) & "II*" & ChrW(0)))
+        exifWriter.Write(8)
+        exifWriter.Write(CShort(1))
+        exifWriter.Write(CShort(270))
+        exifWriter.Write(CShort(2))
+        exifWriter.Write(CInt(description.Length))
+        exifWriter.Write(26)
+        exifWriter.Write(0)
+        exifWriter.Write(description.ToArray())
+        Dim jpeg() As Byte = plain.ToArray()
+        Using file As New IO.FileStream(path, IO.FileMode.Create)
+            file.Write(jpeg, 0, 2)
+            file.Write({&HFF, &HE1, CByte((exif.Length + 2) \ 256), CByte((exif.Length + 2) Mod 256)}, 0, 4)
+            exif.WriteTo(file)
+            file.Write(jpeg, 2, jpeg.Length - 2)
         End Using
         Return path
     End Function
