@@ -37,9 +37,12 @@ Public Class frmEditOwners
     Public Event EventOwnersChanged()
 
     Private Sub frmEditOwners_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        ' A cancelled close keeps this instance alive to be shown again.
-        Me.Hide()
-        e.Cancel = True
+        ' A cancelled close keeps this instance alive to be shown again. A dialog's close keeps it
+        ' already, and under Mono a cancelled one leaves the other windows disabled.
+        If Not Me.Modal Then
+            Me.Hide()
+            e.Cancel = True
+        End If
         RaiseEvent EventOwnersChanged()
     End Sub
 End Class

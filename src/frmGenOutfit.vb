@@ -698,6 +698,8 @@ Public Class frmGenOutfit
             Dim response As System.Net.HttpWebResponse = request.GetResponse
             Dim sr As New System.IO.StreamReader(response.GetResponseStream)
             rssdataset.ReadXml(sr)
+            ' Closed, so that the connection is free for the next fetch.
+            response.Close()
         Catch ex As Exception
             MsgBox(ex.ToString)
         End Try

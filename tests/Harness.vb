@@ -1,5 +1,7 @@
 Imports System.Reflection
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Runs the tests' window work on one thread, as the program runs on its one window thread, and
 ''' drives the program as a user does: clicks, menus and the answers to its dialogs.
@@ -29,9 +31,11 @@ Friend Module Harness
             work.Add(Sub()
                          Try
                              body()
+                             If pending.Count > 0 Then Throw New Exception(pending.Count & " dialog(s) to answer did not open")
                          Catch ex As Exception
                              failure = ex
                          End Try
+                         pending.Clear()
                          done.Set()
                      End Sub)
             done.Wait()
@@ -47,23 +51,34 @@ Friend Module Harness
         Loop While Now < until
     End Sub
 
+    Private ReadOnly pending As New Queue(Of Action(Of Form))
+    Private ReadOnly answered As New List(Of Form)
+    Private dialogTimer As Timer
+
     ''' <summary>
-    ''' Answers the modal dialogs the next action opens, in order, one response each.
+    ''' Answers the modal dialogs the next actions open, in order, one response each.
     ''' </summary>
     Friend Sub AnswerDialogs(ByVal ParamArray responses() As Action(Of Form))
-        Dim pending As New Queue(Of Action(Of Form))(responses)
-        Dim answered As New List(Of Form)
-        Dim myTimer As New Timer With {.Interval = 200}
-        AddHandler myTimer.Tick, Sub()
-                                     For Each dialog As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                         If pending.Count > 0 AndAlso dialog.Modal AndAlso dialog.Visible AndAlso Not answered.Contains(dialog) Then
-                                             answered.Add(dialog)
-                                             pending.Dequeue()(dialog)
-                                         End If
-                                     Next
-                                     If pending.Count = 0 Then myTimer.Stop()
-                                 End Sub
-        myTimer.Start()
+        For Each response As Action(Of Form) In responses
+            pending.Enqueue(response)
+        Next
+        If dialogTimer Is Nothing Then
+            dialogTimer = New Timer With {.Interval = 200}
+            AddHandler dialogTimer.Tick, AddressOf AnswerNextDialog
+        End If
+        dialogTimer.Start()
+    End Sub
+
+    Private Sub AnswerNextDialog(ByVal sender As Object, ByVal e As EventArgs)
+        ' A dialog shown again, such as the folder browser, is a new one to answer.
+        answered.RemoveAll(Function(dialog) Not dialog.Visible)
+        For Each dialog As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If pending.Count > 0 AndAlso dialog.Modal AndAlso dialog.Visible AndAlso Not answered.Contains(dialog) Then
+                answered.Add(dialog)
+                pending.Dequeue()(dialog)
+            End If
+        Next
+        If pending.Count = 0 Then dialogTimer.Stop()
     End Sub
 
     ''' <summary>
