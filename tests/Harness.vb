@@ -59,6 +59,8 @@ Friend Module Harness
     ''' Answers the modal dialogs the next actions open, in order, one response each.
     ''' </summary>
     Friend Sub AnswerDialogs(ByVal ParamArray responses() As Action(Of Form))
+        ' A dialog shown again, such as the folder browser, is a new one to answer.
+        answered.RemoveAll(Function(dialog) Not dialog.Visible)
         For Each response As Action(Of Form) In responses
             pending.Enqueue(response)
         Next
@@ -70,8 +72,6 @@ Friend Module Harness
     End Sub
 
     Private Sub AnswerNextDialog(ByVal sender As Object, ByVal e As EventArgs)
-        ' A dialog shown again, such as the folder browser, is a new one to answer.
-        answered.RemoveAll(Function(dialog) Not dialog.Visible)
         For Each dialog As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If pending.Count > 0 AndAlso dialog.Modal AndAlso dialog.Visible AndAlso Not answered.Contains(dialog) Then
                 answered.Add(dialog)
