@@ -13,20 +13,18 @@ Public Class frmOutfit
     End Sub
 
     ''' <summary>
-    ''' Stacks the three pictures in thirds of the window, each scaled to its third's height.
+    ''' Stacks the three pictures in thirds of the window, each scaled to fit its third.
     ''' </summary>
     Friend Sub newPicture()
         Dim slotHeight As Integer = Me.ClientSize.Height \ 3
         Dim counter As Integer = 0
         For Each pb As PictureBox In New PictureBox() {pbTop, pbMiddle, pbBottom}
-            pb.Top = counter * slotHeight
-            pb.Height = slotHeight
-            If pb.Image Is Nothing Then
-                pb.Width = 0
-            Else
-                pb.Width = CInt(pb.Image.Width * slotHeight / pb.Image.Height)
+            pb.Size = Size.Empty
+            If pb.Image IsNot Nothing Then
+                Dim scale As Double = Math.Min(slotHeight / pb.Image.Height, Me.ClientSize.Width / pb.Image.Width)
+                pb.Size = New Size(CInt(pb.Image.Width * scale), CInt(pb.Image.Height * scale))
             End If
-            pb.Left = (Me.ClientSize.Width - pb.Width) \ 2
+            pb.Location = New Point((Me.ClientSize.Width - pb.Width) \ 2, counter * slotHeight)
             counter += 1
         Next
     End Sub

@@ -20,7 +20,7 @@ Module mGlobal
     Friend GarrCheckedOwners() As String
 
     Friend GselectPenSize As Integer = 2
-    Friend GselectPrimaryTypePenColor As Color = Color.Red
+    Friend GselectPrimaryTypePenColor As Color = Color.Magenta
     Friend GselectPrimaryDashStyle As DashStyle = DashStyle.Solid
     Friend GselectSecondaryTypePenColor As Color = Color.Blue
     Friend GselectSecondaryDashStyle As DashStyle = DashStyle.Dash
