@@ -108,11 +108,10 @@ Module mGlobal
         dirty = False
         Dim boxes() As DataRow = GobjGarments.ColorSelectionBox.Select("GarmentId = '" & garmentId & "' and Type in ('P','S')")
         If boxes.Length = 0 Then Return
-        For Each oldColor As DataRow In GobjGarments.PrimaryColors.Select("Garmentid = '" & garmentId & "'")
-            GobjGarments.PrimaryColors.Rows.Remove(oldColor)
-        Next
-        For Each oldColor As DataRow In GobjGarments.SecondaryColors.Select("Garmentid = '" & garmentId & "'")
-            GobjGarments.SecondaryColors.Rows.Remove(oldColor)
+        For Each colors As DataTable In New DataTable() {GobjGarments.PrimaryColors, GobjGarments.SecondaryColors}
+            For Each oldColor As DataRow In colors.Select("Garmentid = '" & garmentId & "'")
+                colors.Rows.Remove(oldColor)
+            Next
         Next
         For Each box As garments.ColorSelectionBoxRow In boxes
             Dim region As Rectangle = Rectangle.Intersect(New Rectangle(box.Top, box.Left, box.Heighth, box.Width), New Rectangle(Point.Empty, myBitmap.Size))
