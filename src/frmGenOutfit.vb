@@ -472,7 +472,7 @@ Public Class frmGenOutfit
             sTempCHeckList = sTempCHeckList & "," & sTemp
         Next
         sTempCHeckList = Mid(sTempCHeckList, 2)
-        SaveSetting("IXVENOR", "Startup", "middleCategories", sTempCHeckList)
+        SaveSetting("IXVENOR", "Startup", "MiddleCategories", sTempCHeckList)
 
         sTempCHeckList = ""
         For Each sTemp As String In clbBottom.CheckedItems

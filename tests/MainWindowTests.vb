@@ -84,13 +84,14 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub ArrangeByDatesReloadsTheRowsAndClosingSavesCategoriesOwnersAndData()
+    Public Sub ArrangeByDatesReloadsTheRowsAndClosingSavesCategoriesOwnersAndDataForTheNextStart()
         OnUi(Sub()
                  Dim main As frmGenOutfit = StartMain(Wardrobe(NewWorkFolder()))
                  GobjGarments.datesWorn.Rows.Add("3", "Ann", Today)
                  main.mnuUnfilter.PerformClick()
                  Assert.Equal({"1", "2", "3"}, RowIds(main.pTop))
 
+                 main.clbMiddle.SetItemChecked(main.clbMiddle.FindStringExact("Belt"), True)
                  main.clbBottom.SetItemChecked(main.clbBottom.FindStringExact("Belt"), True)
                  main.mnuChooseOwners.MenuItems(1).PerformClick()
                  IO.File.Delete(DatabasePath())
@@ -100,6 +101,11 @@ Public Class MainWindowTests
                  saved.ReadXml(DatabasePath(), XmlReadMode.IgnoreSchema)
                  Assert.Equal("T", saved.Owners(1).Checked)
                  Assert.Equal(3, saved.datesWorn.Count)
+
+                 Dim again As frmGenOutfit = StartMain(saved)
+                 Assert.True(again.clbMiddle.GetItemChecked(again.clbMiddle.FindStringExact("Belt")))
+                 Assert.Contains("7", RowIds(again.pMiddle))
+                 again.Close()
              End Sub)
     End Sub
 End Class
