@@ -134,16 +134,16 @@ Module mColors
         Dim lCompare As Long
 
         ' Complement and triad hues are derived from each non-grey source primary and compared
-        ' with every non-grey compare primary. Hue differences are plain absolute values on the
-        ' 0..1 scale, so the match distances are in that unit too.
+        ' with every non-grey compare primary. Hue differences are taken the short way round the
+        ' 0..1 circle, so 0.98 and 0.01 are 0.03 apart; the match distances are in that unit too.
         For lSource = 0 To UBound(SourcePrimaryColorsHSL)
             If Not GbIsGray(SourcePrimaryColorsHSL(lSource), myFasionBias.mGrayStartSaturation) Then
                 GetComplement(SourcePrimaryColorsHSL(lSource), complementHSL, leftTriadHSL, rightTriadHSL)
                 For lCompare = 0 To UBound(ComparePrimaryColorsHSL)
                     If Not GbIsGray(ComparePrimaryColorsHSL(lCompare), myFasionBias.mGrayStartSaturation) Then
-                        If Math.Abs(complementHSL.H - ComparePrimaryColorsHSL(lCompare).H) <= myFasionBias.mComplementMatchDistance Then lComplementMatch = 1
-                        If Math.Abs(rightTriadHSL.H - ComparePrimaryColorsHSL(lCompare).H) <= myFasionBias.mTriadMatchDistance Then lRightTriadMatch = 1
-                        If Math.Abs(leftTriadHSL.H - ComparePrimaryColorsHSL(lCompare).H) <= myFasionBias.mTriadMatchDistance Then lLeftTriadMatch = 1
+                        If Math.Min(Math.Abs(complementHSL.H - ComparePrimaryColorsHSL(lCompare).H), 1 - Math.Abs(complementHSL.H - ComparePrimaryColorsHSL(lCompare).H)) <= myFasionBias.mComplementMatchDistance Then lComplementMatch = 1
+                        If Math.Min(Math.Abs(rightTriadHSL.H - ComparePrimaryColorsHSL(lCompare).H), 1 - Math.Abs(rightTriadHSL.H - ComparePrimaryColorsHSL(lCompare).H)) <= myFasionBias.mTriadMatchDistance Then lRightTriadMatch = 1
+                        If Math.Min(Math.Abs(leftTriadHSL.H - ComparePrimaryColorsHSL(lCompare).H), 1 - Math.Abs(leftTriadHSL.H - ComparePrimaryColorsHSL(lCompare).H)) <= myFasionBias.mTriadMatchDistance Then lLeftTriadMatch = 1
                     Else
                         ' A grey compare colour against a coloured source can still set the BW bit
                         ' through gBWmatch.
@@ -342,7 +342,7 @@ Module mColors
         ElseIf Source.H <= 180 Then
             Complement.H = (Source.H - 121) / 4
         ElseIf Source.H <= 240 Then
-            Complement.H = (Source.H - 180) / 2
+            Complement.H = (Source.H - 120) / 4
         ElseIf Source.H <= 300 Then
             Complement.H = (Source.H - 180) / 2
         Else

@@ -17,6 +17,11 @@ Public Class RulesTests
                  AddColors("darkGrey", Color.FromArgb(30, 30, 30))
                  AddColors("jeans", Color.Navy, fabric:="Denim")
                  AddColors("blue", Color.Blue)
+                 ' Hues of 181 and 115 degrees have their complements near 15 and 355 degrees.
+                 AddColors("azure", Color.FromArgb(0, 251, 255))
+                 AddColors("orange", Color.FromArgb(255, 126, 0))
+                 AddColors("green", Color.FromArgb(21, 255, 0))
+                 AddColors("scarlet", Color.FromArgb(255, 8, 0))
                  myFasionBias.mJeansMatch = True
                  Assert.Equal(1L, gNewMatch("red", "whiteTrim"))
                  Assert.Equal(2L, gNewMatch("red", "redTrim"))
@@ -25,6 +30,8 @@ Public Class RulesTests
                  Assert.Equal(128L, gNewMatch("grey", "red"))
                  Assert.Equal(0L, gNewMatch("red", "darkGrey"))
                  Assert.Equal(16L, gNewMatch("blue", "jeans"))
+                 Assert.Equal(4L, gNewMatch("azure", "orange"))
+                 Assert.Equal(4L, gNewMatch("green", "scarlet"))
                  myFasionBias.mJeansMatch = False
                  Assert.Equal(0L, gNewMatch("blue", "jeans"))
                  myFasionBias.mJeansMatch = True
