@@ -59,9 +59,12 @@ Public Class PictureboxWithSelections
                         MyPen.Color = mGlobal.GselectCalibrateTypePenColor
                         MyPen.DashStyle = mGlobal.GselectCalibrateDashStyle
                     End If
-                    Me.CreateGraphics.DrawRectangle(MyPen, sstartY, sStartX, sheighth, swidth)
+                    Using myGraphics As Graphics = Me.CreateGraphics
+                        myGraphics.DrawRectangle(MyPen, sstartY, sStartX, sheighth, swidth)
+                    End Using
                 End With
             Next
+            MyPen.Dispose()
         End If
     End Sub
 

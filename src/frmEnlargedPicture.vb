@@ -117,6 +117,9 @@ Public Class frmEnlargedPicture
         ' SpaceBar plus Left alternative for a calibration region.
         bShiftDown = (GetAsyncKeyState(&H20) And &H8000)
         Try
+            ' A press without a drag leaves no size from an earlier drag.
+            selectWidth = 0
+            selectHeight = 0
             If e.Button = MouseButtons.Middle Or (e.Button = MouseButtons.Left And bShiftDown) Then
 
                 selectX = e.X
@@ -170,6 +173,9 @@ Public Class frmEnlargedPicture
 
         Try
             Me.Cursor = Cursors.Default
+            If pbEnlargedPicture.Image Is Nothing Then
+                Return
+            End If
             ' Marked dirty on every mouse release, even when no region is stored.
             ImDirty = True
 
@@ -228,7 +234,9 @@ Public Class frmEnlargedPicture
                 ' Width and height go negative when dragging up or left of the anchor.
                 selectWidth = e.X - selectX
                 selectHeight = e.Y - selectY
-                pbEnlargedPicture.CreateGraphics.DrawRectangle(selectPen, selectX, selectY, selectWidth, selectHeight)
+                Using myGraphics As Graphics = pbEnlargedPicture.CreateGraphics
+                    myGraphics.DrawRectangle(selectPen, selectX, selectY, selectWidth, selectHeight)
+                End Using
             End If
             System.GC.Collect()
         Catch ex As Exception
@@ -260,6 +268,7 @@ Public Class frmEnlargedPicture
             ' The copy is made at the image's own size, not the stretched display size.
             Dim myBM As New Bitmap(pbEnlargedPicture.Image, pbEnlargedPicture.Image.Width, pbEnlargedPicture.Image.Height)
             gEvaluateColors(ImDirty, myBM, bThereWereNewColors, GCurrentGarmentId)
+            myBM.Dispose()
             ' evntColorChanged is raised only when the flag comes back True; with no image nothing
             ' is evaluated and no event is raised.
             If bThereWereNewColors Then
@@ -329,10 +338,10 @@ Public Class frmEnlargedPicture
         End If
         For Each colorSelectionBoxRow In drColorSelectionBoxes
             drColorSelectionBox = colorSelectionBoxRow
-            thisYCoord = CInt(CType(drColorSelectionBox.Top, Double) / ratio)
-            thisXCoord = CInt(CType(drColorSelectionBox.Left, Double) / ratio)
-            thisWidth = CInt(CType(drColorSelectionBox.Width, Double) / ratio)
-            thisHeight = CInt(CType(drColorSelectionBox.Heighth, Double) / ratio)
+            thisYCoord = CInt(CType(drColorSelectionBox.Top, Double) * ratio)
+            thisXCoord = CInt(CType(drColorSelectionBox.Left, Double) * ratio)
+            thisWidth = CInt(CType(drColorSelectionBox.Width, Double) * ratio)
+            thisHeight = CInt(CType(drColorSelectionBox.Heighth, Double) * ratio)
             ' Every type other than "P", calibration included, is drawn with the secondary pen.
             If drColorSelectionBox.Type = "P" Then
                 incommingPen.Color = GselectPrimaryTypePenColor

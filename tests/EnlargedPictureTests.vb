@@ -48,6 +48,8 @@ Public Class EnlargedPictureTests
                  Drag(MouseButtons.Left, 40, 40, 240, 440)
                  Drag(MouseButtons.Right, 400, 40, 600, 440)
                  Drag(MouseButtons.Middle, 300, 0, 340, 20)
+                 ' A click without a drag marks nothing.
+                 MouseClick(GfrmEnlargerdPicture.pbEnlargedPicture, MouseButtons.Left, 300, 300)
                  Dim boxes() As String = Regions("1")
                  Assert.Equal({"P", "S", "C"}, boxes.Select(Function(b) b.Substring(0, 1)))
                  ' x, y, width and height in image pixels, as far as the window's scale allows.
