@@ -157,6 +157,8 @@ Public Class frmGarmentEntry
                 Dim myg As Graphics
                 myg = System.Drawing.Graphics.FromImage(myBitmap)
                 myg.DrawString(MyText, myFont, Brushes.Black, 100, 100)
+                myg.Dispose()
+                myFont.Dispose()
                 Me.pbGarmentPicture.Image = myBitmap
             End Try
             picHeight = Me.pbGarmentPicture.Image.Height
@@ -246,7 +248,7 @@ Public Class frmGarmentEntry
         Me.editid.DataBindings.Add("text", objGarments, "garment.id")
         Me.editpictureLocation.DataBindings.Add("text", objGarments, "garment.pictureLocation")
 
-        Me.BindingContext.Item(objGarments, "garment").Position = 1
+        Me.BindingContext.Item(objGarments, "garment").Position = 0
         objgarments_PositionChanged()
 
         AddColorLables()
@@ -432,6 +434,9 @@ Public Class frmGarmentEntry
                     Me.pbGarmentPicture.Visible = True
                     Exit Sub
                 End If
+                ' The user declined the reused picture, and a row without picture has no file to
+                ' compare with.
+                Exit Sub
             End If
             ' Dropping the file already shown does nothing. Only the first dropped file is used.
             If FileList(0) <> Me.pbGarmentPicture.Tag Then
@@ -512,6 +517,7 @@ Public Class frmGarmentEntry
             RaiseEvent eventEditsReverted()
         End If
         Me.Hide()
+        RemoveHandler GfrmEnlargerdPicture.evntColorChanged, AddressOf ColorsChannged
         ' The reference is cleared so the next opening builds a new form.
         GarmentEntryForm = Nothing
         System.GC.Collect()
@@ -620,9 +626,13 @@ Public Class frmGarmentEntry
         newstream.Position = 0
 
         DrawingBitmap = System.Drawing.Image.FromFile(CurrentGarment.pictureLocation)
-        ' An existing property item is reused as the template, so the source picture must carry at
-        ' least one property item.
-        myProp = DrawingBitmap.PropertyItems(0)
+        ' An existing property item is reused as the template; a picture that carries none gets a
+        ' new one.
+        If DrawingBitmap.PropertyItems.Length > 0 Then
+            myProp = DrawingBitmap.PropertyItems(0)
+        Else
+            myProp = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(System.Drawing.Imaging.PropertyItem)), System.Drawing.Imaging.PropertyItem)
+        End If
         myProp.Id = 270
         myProp.Type = 2                                             ' 2 = string
         myProp.Len = newstream.Length
@@ -644,6 +654,7 @@ Public Class frmGarmentEntry
         ' The relative paths resolve against the process's current directory, not the executable's
         ' folder.
         DrawingBitmap.Save("./exports/" & guid.ToString & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+        DrawingBitmap.Dispose()
 
         newstream.Close()
         System.GC.Collect()

@@ -86,16 +86,23 @@ Public Class PictureTests
                  db.Owners.Rows.Add("Ann", "T")
                  AddGarment(db, "1", "Ann", "Pants", MakePicture(folder & "/1.png", Color.Red))
                  AddGarment(db, "2", "Ann", "Pants", MakePicture(folder & "/2.png", Color.Red))
+                 AddGarment(db, "3", "Ann", "Belt")("pictureLocation") = DBNull.Value
                  Dim main As frmGenOutfit = StartMain(db)
                  main.MenuItem3.PerformClick()
                  Dim editor As frmGarmentEntry = GarmentEntryForm
+                 editor.btnNavNext.PerformClick()
                  Dim dropped As String = MakeTaggedPicture(folder & "/dropped.jpg", Color.Blue, Exported())
                  CallMember(editor.panGarmentPicture, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {dropped}), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
                  editor.btnSave.PerformClick()
                  Assert.Equal(dropped, GobjGarments.garment(1).pictureLocation)
                  Assert.Equal({"Skirt (Long)", "Plaid", "Acme", "Small", "Denim"}, {GobjGarments.garment(1).category, GobjGarments.garment(1).pattern, GobjGarments.garment(1).brand, GobjGarments.garment(1).size, GobjGarments.garment(1).FabricType})
 
-                 ' A picture another garment uses is taken only when the user says so.
+                 ' A picture another garment uses is taken only when the user says so, also by a
+                 ' garment without a picture.
+                 editor.btnLast.PerformClick()
+                 AnswerDialogs(ClickButton("No"))
+                 CallMember(editor.panGarmentPicture, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {dropped}), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
+                 Assert.NotEqual(dropped, GobjGarments.garment(2)("pictureLocation").ToString())
                  editor.btnNavFirst.PerformClick()
                  AnswerDialogs(ClickButton("No"))
                  CallMember(editor.panGarmentPicture, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {dropped}), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
@@ -116,6 +123,11 @@ Public Class PictureTests
                  SaveSetting("IXVENOR", "Startup", "ExportOn", "True")
                  Dim db As New garments
                  AddGarment(db, "1", "Ann", "Pants", MakeTaggedPicture(folder & "/1.jpg", Color.Red, Exported()))
+                 ' A JPEG without EXIF data, which carries no property items.
+                 Using plain As New Bitmap(64, 48)
+                     plain.Save(folder & "/2.jpg", Imaging.ImageFormat.Jpeg)
+                 End Using
+                 AddGarment(db, "2", "Ann", "Pants", folder & "/2.jpg")
                  Dim main As frmGenOutfit = StartMain(db)
                  main.MenuItem3.PerformClick()
                  Dim editor As frmGarmentEntry = GarmentEntryForm
@@ -124,6 +136,9 @@ Public Class PictureTests
                  Dim written() As String = IO.Directory.GetFiles(folder & "/exports")
                  Assert.Matches("/[0-9a-f-]{36}\.jpg$", written.Single())
                  Assert.Equal(New Size(640, 480), Image.FromFile(written.Single()).Size)
+                 editor.btnNavNext.PerformClick()
+                 editor.btnExportToFile.PerformClick()
+                 Assert.Equal(2, IO.Directory.GetFiles(folder & "/exports").Length)
                  AnswerDialogs(ClickButton("No"))
                  editor.Close()
                  main.Close()
