@@ -338,8 +338,9 @@ Public Class frmGenOutfit
                     .SizeMode = PictureBoxSizeMode.StretchImage
                     .Top = 5
                     ' The scale factor is the image height over the top-row height, rounded to a
-                    ' whole number. For example, 480 / 120 gives 4, so the box becomes 130 x 90.
-                    Dim myFactor As Long = CType(.Image.Height / pTop.Height, Long)
+                    ' whole number and at least 1. For example, 480 / 120 gives 4, so the box
+                    ' becomes 130 x 90.
+                    Dim myFactor As Long = Math.Max(1, CType(.Image.Height / pTop.Height, Long))
                     .Height = CType(.Image.Height / myFactor - 30, Integer)
                     .Width = CType(.Image.Width / myFactor - 30, Integer)
                     .Left = CType(lngLeft, Integer)
@@ -420,7 +421,7 @@ Public Class frmGenOutfit
         Dim sOwners As String = "('"
         Dim mnuChildOwners As MenuItem
         For Each mnuChildOwners In mnuChooseOwners.MenuItems
-            If mnuChildOwners.Checked Then sOwners = sOwners & mnuChildOwners.Text & "','"
+            If mnuChildOwners.Checked Then sOwners = sOwners & Replace(mnuChildOwners.Text, "'", "''") & "','"
         Next
         ' Trims the trailing "','". For example, owners X and Y give "('X','Y','", which becomes
         ' "('X','Y'" and then "('X','Y')". With none checked, "('" trims to "" and then becomes
@@ -429,7 +430,7 @@ Public Class frmGenOutfit
         sOwners = sOwners & ")"
         sTempCategory = "('"
         For Each sChoice As String In ckBox.CheckedItems
-            sTempCategory = sTempCategory & sChoice & "','"
+            sTempCategory = sTempCategory & Replace(sChoice, "'", "''") & "','"
         Next
         sTempCategory = Strings.Left(sTempCategory, sTempCategory.Length - 2)
         sTempCategory = sTempCategory & ")"
@@ -486,7 +487,7 @@ Public Class frmGenOutfit
         ' with no row is skipped by the empty Catch.
         For Each mnuChildOwners In mnuChooseOwners.MenuItems
             Dim Ownersrows As garments.OwnersRow()
-            Ownersrows = CType(GobjGarments.Owners.Select("Owner = '" & mnuChildOwners.Text & "'"), garments.OwnersRow())
+            Ownersrows = CType(GobjGarments.Owners.Select("Owner = '" & Replace(mnuChildOwners.Text, "'", "''") & "'"), garments.OwnersRow())
             Try
                 If mnuChildOwners.Checked Then
                     Ownersrows(0).Checked = "T"
@@ -620,6 +621,8 @@ Public Class frmGenOutfit
             sToolTipText = sToolTipText & sTempComma & "Unstable-Black/White"
             sTempComma = vbCrLf
         End If
+        myGraphics.Dispose()
+        myPen.Dispose()
         pbNew.Image = CType(myBitMap, Image)
         ' A result with no bits set adds no marks and shows "No Match" above the garment details.
         If sToolTipText = "" Then sToolTipText = "No Match"
@@ -731,7 +734,8 @@ Public Class frmGenOutfit
             ' "" here, so the fallback text is used in that case.
             If strForcast = "" Then strForcast = "Fash-N-Friend: Unable to determine Weather. Use options->Set Weather Location to update"
         End Try
-        Me.Text = strForcast
+        ' The title is set on the window's own thread, once it is no longer waiting on this one.
+        Me.BeginInvoke(New MethodInvoker(Sub() Me.Text = strForcast))
         ' The high temperature is taken from the first forecast row only when rows arrived.
         ' CurrentHighTempAssigned is what enables ApplyWeatherFilter.
         If Not ForcastDays Is Nothing AndAlso ForcastDays.Length > 0 Then
@@ -778,7 +782,7 @@ Public Class frmGenOutfit
             While sFileName <> ""
                 Try
                     pb2.Image = System.Drawing.Bitmap.FromFile(FBDProcessDir.SelectedPath & "\" & sFileName)
-                    drs = CType(GobjGarments.garment.Select("pictureLocation = '" & FBDProcessDir.SelectedPath & "\" & sFileName & "'"), garments.garmentRow())
+                    drs = CType(GobjGarments.garment.Select("pictureLocation = '" & Replace(FBDProcessDir.SelectedPath & "\" & sFileName, "'", "''") & "'"), garments.garmentRow())
                     If drs.Length = 0 Then
                         id = findMaxId() + 1
                         GobjGarments.garment.AddgarmentRow(id.ToString, "None", "None", "None", "None", "None", FBDProcessDir.SelectedPath & "\" & sFileName, "", "", "", "", "", "")
@@ -862,7 +866,7 @@ Public Class frmGenOutfit
             HighTempatureString = " HighTempature = '" & Tempature.ToString & "' "
             ' Rows are matched on the band value as text, so HighTempature must hold the same
             ' digits as the limit.
-            mySeletRows = CType(GobjGarments.T_Categories_Tempature.Select("Owner = '" & Owner & "' and " & HighTempatureString), garments.T_Categories_TempatureRow())
+            mySeletRows = CType(GobjGarments.T_Categories_Tempature.Select("Owner = '" & Replace(Owner, "'", "''") & "' and " & HighTempatureString), garments.T_Categories_TempatureRow())
             For Each myRow In mySeletRows
                 ' Location picks the row: 1, 4 or 7 is top, 2, 5 or 8 is middle, and 3, 6 or 9 is
                 ' bottom. Checked rows tick the category and unchecked rows clear it; categories
@@ -960,6 +964,9 @@ Public Class frmGenOutfit
             gDataBaseName = OFDOpen.FileName
             SaveSetting("IXVENOR", "Startup", "Database", gDataBaseName)
             GarmentsEdited()
+            AddOwnersToHistoricalMenu()
+            AddOwnersToWeatherPrefMenu()
+            AddOwnersTomnuWeatherPrefs()
         End If
     End Sub
     Private Sub MnuNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuNew.Click
@@ -968,6 +975,9 @@ Public Class frmGenOutfit
             gDataBaseName = OFDOpen.FileName
             SaveSetting("IXVENOR", "Startup", "Database", gDataBaseName)
             GarmentsEdited()
+            AddOwnersToHistoricalMenu()
+            AddOwnersToWeatherPrefMenu()
+            AddOwnersTomnuWeatherPrefs()
         End If
     End Sub
     Private Sub frmGenOutfit_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseEnter
@@ -1033,7 +1043,7 @@ Public Class frmGenOutfit
                 drsImported = CType(MyGarmentsLocal.garment.Select(""), garments.garmentRow())
                 Try
                     pb2.Image = System.Drawing.Bitmap.FromFile(drsImported(0).pictureLocation)
-                    drs = CType(GobjGarments.garment.Select("pictureLocation = '" & drsImported(0).pictureLocation & "'"), garments.garmentRow())
+                    drs = CType(GobjGarments.garment.Select("pictureLocation = '" & Replace(drsImported(0).pictureLocation, "'", "''") & "'"), garments.garmentRow())
                     If drs.Length = 0 Then
                         id = findMaxId() + 1
                         With drsImported(0)
@@ -1105,7 +1115,7 @@ Public Class frmGenOutfit
         drsImported = CType(MyGarmentsLocal.garment.Select(""), garments.garmentRow())
         Try
             pb2.Image = System.Drawing.Bitmap.FromFile(drsImported(0).pictureLocation)
-            drs = CType(GobjGarments.garment.Select("pictureLocation = '" & drsImported(0).pictureLocation & "'"), garments.garmentRow())
+            drs = CType(GobjGarments.garment.Select("pictureLocation = '" & Replace(drsImported(0).pictureLocation, "'", "''") & "'"), garments.garmentRow())
             If drs.Length = 0 Then
                 id = findMaxId() + 1
                 With drsImported(0)
@@ -1164,7 +1174,7 @@ Public Class frmGenOutfit
             While sFileName <> ""
                 Try
                     pb2.Image = System.Drawing.Bitmap.FromFile(FBDProcessDir.SelectedPath & IO.Path.DirectorySeparatorChar & sFileName)
-                    drs = CType(GobjGarments.garment.Select("pictureLocation = '" & FBDProcessDir.SelectedPath & IO.Path.DirectorySeparatorChar & sFileName & "'"), garments.garmentRow())
+                    drs = CType(GobjGarments.garment.Select("pictureLocation = '" & Replace(FBDProcessDir.SelectedPath & IO.Path.DirectorySeparatorChar & sFileName, "'", "''") & "'"), garments.garmentRow())
                     ' The stored path is the duplicate test; the same picture at another path is
                     ' imported again.
                     If drs.Length = 0 Then

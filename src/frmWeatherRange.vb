@@ -93,7 +93,7 @@ Public Class frmWeatherRange
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim ResultRows() As garments.T_Categories_TempatureRow
-        ResultRows = GobjGarments.T_Categories_Tempature.Select("Owner = 'Dana'")
+        ResultRows = GobjGarments.T_Categories_Tempature.Select("Owner = '" & Replace(CurrentOwner, "'", "''") & "'")
         For Each ThisRow As garments.T_Categories_TempatureRow In ResultRows
             GobjGarments.T_Categories_Tempature.RemoveT_Categories_TempatureRow(ThisRow)
         Next

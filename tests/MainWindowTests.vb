@@ -1,12 +1,13 @@
 Public Class MainWindowTests
     ''' <summary>
     ''' Ann (checked) has three tops worn 3 days ago, yesterday and never, a middle and a bottom;
-    ''' Bob (not checked) has a top; a belt is in no ticked category.
+    ''' Bob (not checked) has a top, D'Arcy (not checked) shoes; a belt is in no ticked category.
     ''' </summary>
     Private Shared Function Wardrobe(ByVal folder As String) As garments
         Dim db As New garments
         db.Owners.Rows.Add("Ann", "T")
         db.Owners.Rows.Add("Bob", "F")
+        db.Owners.Rows.Add("D'Arcy", "F")
         For Each id As String In {"1", "2", "3"}
             AddGarment(db, id, "Ann", "T Shirt", MakePicture(folder & "/" & id & ".png", Color.Red))
         Next
@@ -14,6 +15,7 @@ Public Class MainWindowTests
         AddGarment(db, "5", "Ann", "Pants", MakePicture(folder & "/5.png", Color.Blue))
         AddGarment(db, "6", "Ann", "Shoes", MakePicture(folder & "/6.png", Color.Black))
         AddGarment(db, "7", "Ann", "Belt", MakePicture(folder & "/7.png", Color.Black))
+        AddGarment(db, "8", "D'Arcy", "Shoes", MakePicture(folder & "/8.png", Color.Black))
         db.datesWorn.Rows.Add("1", "Ann", Today.AddDays(-3))
         db.datesWorn.Rows.Add("2", "Ann", Today.AddDays(-1))
         Return db
@@ -27,7 +29,7 @@ Public Class MainWindowTests
                  Assert.Equal({"3", "1", "2"}, RowIds(main.pTop))
                  Assert.Equal({"5"}, RowIds(main.pMiddle))
                  Assert.Equal({"6"}, RowIds(main.pBottom))
-                 Assert.Equal({"Ann", "Bob"}, main.mnuChooseOwners.MenuItems.Cast(Of MenuItem).Select(Function(m) m.Text))
+                 Assert.Equal({"Ann", "Bob", "D'Arcy"}, main.mnuChooseOwners.MenuItems.Cast(Of MenuItem).Select(Function(m) m.Text))
                  Assert.True(main.mnuChooseOwners.MenuItems(0).Checked)
                  Assert.False(main.mnuChooseOwners.MenuItems(1).Checked)
                  Assert.True(main.clbTop.GetItemChecked(main.clbTop.FindStringExact("T Shirt")))
@@ -45,10 +47,16 @@ Public Class MainWindowTests
                  For id As Integer = 1 To myFasionBias.mMaxPictures + 2
                      AddGarment(db, id.ToString, "Ann", "Pants", folder & "/missing" & id & ".png")
                  Next
+                 ' A picture less than half the row high is shown too.
+                 Using small As New Bitmap(60, 40)
+                     small.Save(folder & "/small.png", Imaging.ImageFormat.Png)
+                 End Using
+                 AddGarment(db, "small", "Ann", "Shoes", folder & "/small.png")
                  Dim main As frmGenOutfit = StartMain(db)
                  Assert.Equal(myFasionBias.mMaxPictures, main.pMiddle.Controls.Count)
                  Dim notice As Bitmap = CType(CType(main.pMiddle.Controls(0), PictureBox).Image, Bitmap)
                  Assert.Equal(New Size(640, 480), notice.Size)
+                 Assert.Equal({"small"}, RowIds(main.pBottom))
                  main.Close()
              End Sub)
     End Sub
@@ -93,13 +101,14 @@ Public Class MainWindowTests
 
                  main.clbMiddle.SetItemChecked(main.clbMiddle.FindStringExact("Belt"), True)
                  main.clbBottom.SetItemChecked(main.clbBottom.FindStringExact("Belt"), True)
-                 main.mnuChooseOwners.MenuItems(1).PerformClick()
+                 main.mnuChooseOwners.MenuItems(2).PerformClick()
+                 Assert.Contains("8", RowIds(main.pBottom))
                  IO.File.Delete(DatabasePath())
                  main.Close()
                  Assert.Equal("Belt,Shoes", GetSetting("IXVENOR", "Startup", "BottomCategories"))
                  Dim saved As New garments
                  saved.ReadXml(DatabasePath(), XmlReadMode.IgnoreSchema)
-                 Assert.Equal("T", saved.Owners(1).Checked)
+                 Assert.Equal("T", saved.Owners(2).Checked)
                  Assert.Equal(3, saved.datesWorn.Count)
 
                  Dim again As frmGenOutfit = StartMain(saved)

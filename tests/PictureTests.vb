@@ -14,7 +14,7 @@ Public Class PictureTests
     Public Sub ProcessDirAddsAGarmentPerNewPictureWithItsTaggedDataAndOpensTheEditor()
         OnUi(Sub()
                  Dim folder As String = NewWorkFolder()
-                 Dim pictures As String = IO.Directory.CreateDirectory(folder & "/new").FullName
+                 Dim pictures As String = IO.Directory.CreateDirectory(folder & "/Ann's pictures").FullName
                  Dim db As New garments
                  db.Owners.Rows.Add("Ann", "F")
                  db.Owners.Rows.Add("Bob", "T")

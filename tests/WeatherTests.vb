@@ -21,13 +21,13 @@ Public Class WeatherTests
     Private Const Forecast As String = "Fash-N-Friend: Today - Low:30 High:45 Sunny | Tue - Low:31 High:62 Rain | Wed - Low:20 High:75 Snow"
 
     ''' <summary>
-    ''' Ann's preferences: up to 55 degrees a sweater and no T shirt on top; up to 70 the reverse.
+    ''' D'Arcy's preferences: up to 55 degrees a sweater and no T shirt on top; up to 70 the reverse.
     ''' </summary>
     Private Shared Function Wardrobe() As garments
         Dim db As New garments
-        db.Owners.Rows.Add("Ann", "T")
+        db.Owners.Rows.Add("D'Arcy", "T")
         For Each pref As Object() In {New Object() {"4", "55", "Sweater", True}, New Object() {"4", "55", "T Shirt", False}, New Object() {"7", "70", "T Shirt", True}, New Object() {"7", "70", "Sweater", False}, New Object() {"1", "40", "Vest", True}}
-            db.T_Categories_Tempature.Rows.Add("Ann", pref(0), pref(1), pref(2), pref(3))
+            db.T_Categories_Tempature.Rows.Add("D'Arcy", pref(0), pref(1), pref(2), pref(3))
         Next
         Return db
     End Function
@@ -41,14 +41,19 @@ Public Class WeatherTests
                  Dim chooser As IEWeatherChooser = Application.OpenForms.OfType(Of IEWeatherChooser).Single()
                  Assert.Equal("http://weather.yahoo.com", chooser.ieBrowser.LocationURL)
                  TypeInto(chooser.ieBrowser, "http://weather.yahoo.com/forecast/TEST0001_f.html")
+                 Dim titleSetElsewhere As Boolean = False
+                 AddHandler main.TextChanged, Sub() titleSetElsewhere = titleSetElsewhere Or main.InvokeRequired
                  chooser.Close()
+                 Pump()
                  Assert.Equal(TestFeed, GetSetting("IXVENOR", "Startup", "WatherLocation"))
                  Assert.Equal(Forecast, main.Text)
+                 Assert.False(titleSetElsewhere)
 
                  main.MnuOptionsWeather.PerformClick()
                  chooser = Application.OpenForms.OfType(Of IEWeatherChooser).Single()
                  TypeInto(chooser.ieBrowser, "http://weather.yahoo.com/forecast/UNKNOWN1_f.html")
                  chooser.Close()
+                 Pump()
                  Assert.StartsWith("Fash-N-Friend: Unable to determine Weather", main.Text)
                  main.Close()
              End Sub)
@@ -82,7 +87,8 @@ Public Class WeatherTests
         OnUi(Sub()
                  NewWorkFolder()
                  Dim db As garments = Wardrobe()
-                 db.T_Categories_Tempature.Rows.Add("Ann", "9", "75", "Shoes", True)
+                 db.T_Categories_Tempature.Rows.Add("D'Arcy", "9", "75", "Shoes", True)
+                 db.T_Categories_Tempature.Rows.Add("Dana", "1", "50", "Vest", True)
                  Dim main As frmGenOutfit = StartMain(db)
                  main.mnuEditWeatherPrefs.MenuItems(0).PerformClick()
                  Dim prefs As frmWeatherRange = Application.OpenForms.OfType(Of frmWeatherRange).Single()
@@ -96,10 +102,13 @@ Public Class WeatherTests
                  prefs.CheckedListBox6.SetItemChecked(prefs.CheckedListBox6.FindStringExact("Pants"), True)
                  prefs.txtMidTemp.Text = "60"
                  prefs.btnSave.PerformClick()
-                 Dim rows() As DataRow = GobjGarments.T_Categories_Tempature.Select("Owner = 'Ann'")
+                 Dim rows() As DataRow = GobjGarments.T_Categories_Tempature.Select("Owner = 'D''Arcy'")
                  Assert.Equal(9 * main.clbTop.Items.Count, rows.Length)
-                 Assert.Equal(main.clbTop.Items.Count, GobjGarments.T_Categories_Tempature.Select("Owner = 'Ann' and Location = '5' and HighTempature = '60'").Length)
-                 Assert.Single(GobjGarments.T_Categories_Tempature.Select("Owner = 'Ann' and Location = '2' and HighTempature = '40' and Category = 'Pants' and Checked = true"))
+                 Assert.Equal(main.clbTop.Items.Count, GobjGarments.T_Categories_Tempature.Select("Owner = 'D''Arcy' and Location = '5' and HighTempature = '60'").Length)
+                 Assert.Single(GobjGarments.T_Categories_Tempature.Select("Owner = 'D''Arcy' and Location = '2' and HighTempature = '40' and Category = 'Pants' and Checked = true"))
+                 prefs.Button1.PerformClick()
+                 Assert.Empty(GobjGarments.T_Categories_Tempature.Select("Owner = 'D''Arcy'"))
+                 Assert.Single(GobjGarments.T_Categories_Tempature.Select("Owner = 'Dana'"))
                  prefs.Close()
                  main.Close()
              End Sub)
