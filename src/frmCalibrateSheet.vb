@@ -10,8 +10,10 @@ Public Class frmCalibrateSheet
     End Sub
 
     Private Sub frmCalibrateSheet_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' The dialog's Document is pd, so the printer chosen here is the one pd prints to.
-        PrintDialog1.ShowDialog()
-        pd.Print()
+        ' The dialog's Document is pd, so the printer chosen here is the one pd prints to. Cancel
+        ' prints nothing.
+        If PrintDialog1.ShowDialog() = DialogResult.OK Then
+            pd.Print()
+        End If
     End Sub
 End Class

@@ -42,8 +42,11 @@ Public Class frmImportForm
             Loop
             fs2.Close()
 
-            ' Image.FromFile keeps c:\temp2.jpg open while the picture box uses the image.
-            pbImport.Image = Image.FromFile("c:\temp2.jpg")
+            ' The picture box shows a copy, so c:\temp2.jpg is not kept open and can be written
+            ' again by the next load.
+            Using myImage As Image = Image.FromFile("c:\temp2.jpg")
+                pbImport.Image = New Bitmap(myImage)
+            End Using
 
             fs2 = IO.File.Open("c:\temp2.xml", IO.FileMode.Create)
             Do While fs1.Position < fs1.Length
