@@ -704,7 +704,8 @@ Public Class frmGenOutfit
             ' Closed, so that the connection is free for the next fetch.
             response.Close()
         Catch ex As Exception
-            MsgBox(ex.ToString)
+            ' Shown on the window's own thread, once it is no longer waiting on this one.
+            Me.BeginInvoke(New MethodInvoker(Sub() MsgBox(ex.ToString)))
         End Try
         Try
             ' Forecast rows are read by column position: 0 is the day name, 2 the low, 3 the high,

@@ -56,6 +56,18 @@ Public Class WeatherTests
                  Pump()
                  Assert.StartsWith("Fash-N-Friend: Unable to determine Weather", main.Text)
                  main.Close()
+
+                 ' A saved location that cannot be fetched shows its error on the window's thread.
+                 SaveSetting("IXVENOR", "Startup", "WatherLocation", "not a feed")
+                 Dim errorShownOnWindowThread As Boolean = False
+                 AnswerDialogs(Sub(box)
+                                   errorShownOnWindowThread = Not box.InvokeRequired
+                                   ClickButton("OK")(box)
+                               End Sub)
+                 main = StartMain(Wardrobe())
+                 Assert.True(errorShownOnWindowThread)
+                 Assert.StartsWith("Fash-N-Friend: Unable to determine Weather", main.Text)
+                 main.Close()
              End Sub)
     End Sub
 
