@@ -141,9 +141,9 @@ Module mColors
                 GetComplement(SourcePrimaryColorsHSL(lSource), complementHSL, leftTriadHSL, rightTriadHSL)
                 For lCompare = 0 To UBound(ComparePrimaryColorsHSL)
                     If Not GbIsGray(ComparePrimaryColorsHSL(lCompare), myFasionBias.mGrayStartSaturation) Then
-                        If Math.Min(Math.Abs(complementHSL.H - ComparePrimaryColorsHSL(lCompare).H), 1 - Math.Abs(complementHSL.H - ComparePrimaryColorsHSL(lCompare).H)) <= myFasionBias.mComplementMatchDistance Then lComplementMatch = 1
-                        If Math.Min(Math.Abs(rightTriadHSL.H - ComparePrimaryColorsHSL(lCompare).H), 1 - Math.Abs(rightTriadHSL.H - ComparePrimaryColorsHSL(lCompare).H)) <= myFasionBias.mTriadMatchDistance Then lRightTriadMatch = 1
-                        If Math.Min(Math.Abs(leftTriadHSL.H - ComparePrimaryColorsHSL(lCompare).H), 1 - Math.Abs(leftTriadHSL.H - ComparePrimaryColorsHSL(lCompare).H)) <= myFasionBias.mTriadMatchDistance Then lLeftTriadMatch = 1
+                        If GdHueDistance(complementHSL.H, ComparePrimaryColorsHSL(lCompare).H) <= myFasionBias.mComplementMatchDistance Then lComplementMatch = 1
+                        If GdHueDistance(rightTriadHSL.H, ComparePrimaryColorsHSL(lCompare).H) <= myFasionBias.mTriadMatchDistance Then lRightTriadMatch = 1
+                        If GdHueDistance(leftTriadHSL.H, ComparePrimaryColorsHSL(lCompare).H) <= myFasionBias.mTriadMatchDistance Then lLeftTriadMatch = 1
                     Else
                         ' A grey compare colour against a coloured source can still set the BW bit
                         ' through gBWmatch.
@@ -192,6 +192,13 @@ Module mColors
         Dim bGray As Boolean
         If myHSL.S < myFasionBias.mGrayStartSaturation Then bGray = True
         Return bGray
+    End Function
+
+    ''' <summary>
+    ''' The distance between two hues on the 0..1 circle, taken the short way round.
+    ''' </summary>
+    Friend Function GdHueDistance(ByVal dHue1 As Double, ByVal dHue2 As Double) As Double
+        Return Math.Min(Math.Abs(dHue1 - dHue2), 1 - Math.Abs(dHue1 - dHue2))
     End Function
 
     Friend Function GdFindColorDistance(ByVal color1 As Color, ByVal color2 As Color) As Double
