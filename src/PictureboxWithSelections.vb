@@ -43,10 +43,10 @@ Public Class PictureboxWithSelections
             For Each garmentselectionrecord In garmentselectionrows
                 With garmentselectionrecord
                     ' Assigning the Double to Integer rounds half to even, so 101 * 0.5 gives 50.
-                    sstartY = CDbl(.Top) * scale
-                    sStartX = CDbl(.Left) * scale
-                    swidth = CDbl(.Width) * scale
-                    sheighth = CDbl(.Heighth) * scale
+                    sstartY = .Top * scale
+                    sStartX = .Left * scale
+                    swidth = .Width * scale
+                    sheighth = .Heighth * scale
                     ' Any other type keeps the previous box's pen, or purple at the selected pen
                     ' size for the first box.
                     If .Type = "P" Then

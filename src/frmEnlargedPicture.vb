@@ -300,7 +300,6 @@ Public Class frmEnlargedPicture
         Dim incommingPen As Pen
         Dim drColorSelectionBoxes() As garments.ColorSelectionBoxRow
         Dim drColorSelectionBox As garments.ColorSelectionBoxRow
-        Dim colorSelectionBoxRow As garments.ColorSelectionBoxRow
 
         Dim thisWidth As Integer
         Dim thisHeight As Integer
@@ -336,12 +335,11 @@ Public Class frmEnlargedPicture
         Else
             ratio = rheight
         End If
-        For Each colorSelectionBoxRow In drColorSelectionBoxes
-            drColorSelectionBox = colorSelectionBoxRow
-            thisYCoord = CInt(CType(drColorSelectionBox.Top, Double) * ratio)
-            thisXCoord = CInt(CType(drColorSelectionBox.Left, Double) * ratio)
-            thisWidth = CInt(CType(drColorSelectionBox.Width, Double) * ratio)
-            thisHeight = CInt(CType(drColorSelectionBox.Heighth, Double) * ratio)
+        For Each drColorSelectionBox In drColorSelectionBoxes
+            thisYCoord = CInt(drColorSelectionBox.Top * ratio)
+            thisXCoord = CInt(drColorSelectionBox.Left * ratio)
+            thisWidth = CInt(drColorSelectionBox.Width * ratio)
+            thisHeight = CInt(drColorSelectionBox.Heighth * ratio)
             ' Every type other than "P", calibration included, is drawn with the secondary pen.
             If drColorSelectionBox.Type = "P" Then
                 incommingPen.Color = GselectPrimaryTypePenColor

@@ -48,8 +48,7 @@ Public Class frmGarmentEntry
 
             objgarments_PositionChanged()
         Else
-            Dim dr As MsgBoxResult
-            dr = MsgBox("The last garment can not be removed, you may update it to another garment", MsgBoxStyle.OKOnly)
+            MsgBox("The last garment can not be removed, you may update it to another garment", MsgBoxStyle.OKOnly)
         End If
     End Sub
     Private Sub btnAdd_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAdd.Click
@@ -290,7 +289,6 @@ Public Class frmGarmentEntry
         Dim foundRows() As garments.PrimaryColorsRow
         Dim counter As Integer
         Dim tmptmp() As garments.SecondaryColorsRow
-        Dim tmptmpTmp As garments.SecondaryColorsRow
         Dim tmpControl As Label
         Dim tmpint As Integer
 
@@ -636,7 +634,6 @@ Public Class frmGarmentEntry
         myProp.Id = 270
         myProp.Type = 2                                             ' 2 = string
         myProp.Len = newstream.Length
-        myReader = New System.IO.BinaryReader(newstream)
         myReader = New System.IO.BinaryReader(newstream)
         myProp.Value = myReader.ReadBytes(myReader.BaseStream.Length)
 

@@ -77,7 +77,7 @@ Public Class frmGenOutfit
         ' they are not saved back one by one. Width is restored after, so a size change here runs
         ' the row layout in frmMain_LateResize.
         Me.Width = GetSetting("IXVENOR", "Startup", "Width", 0)
-        VerifyFormCanBeSeen(CType(Me, Form))
+        VerifyFormCanBeSeen(Me)
         AddHandler GfrmEditOwners.EventOwnersChanged, AddressOf Me.LoadOwners
         ' Checking the saved categories in LoadCategories raised ItemCheck and set these flags.
         ' They are cleared so the first pointer entry does not reload rows that are already
@@ -330,9 +330,9 @@ Public Class frmGenOutfit
                         Dim Mfont As New Drawing.Font("Ariel", 20, FontStyle.Regular, GraphicsUnit.Pixel)
                         Dim strMessage As String = "The picture at location:" & vbCrLf & dr.pictureLocation & vbCrLf & "is missing"
                         Dim newGraphics As Graphics
-                        newGraphics = Graphics.FromImage(CType(newBMap, System.Drawing.Image))
+                        newGraphics = Graphics.FromImage(newBMap)
                         newGraphics.DrawString(strMessage, Mfont, Brushes.Black, 100, 100)
-                        .Image = CType(newBMap, System.Drawing.Image)
+                        .Image = newBMap
                     End Try
                     intPan = intPan + 1
                     .SizeMode = PictureBoxSizeMode.StretchImage
@@ -504,15 +504,15 @@ Public Class frmGenOutfit
         ' Saved names are matched exactly against the list items; names not in the list are
         ' ignored.
         Dim sTemp As String = GetSetting("IXVENOR", "Startup", "TopCategories", "Blouse,Collared shirt (Long sleeved),Collared shirt (Short sleeved),Sweater,Sweatshirt,T Shirt,Vest")
-        For Each sTemp2 As String In sTemp.Split(CType(",", Char))
+        For Each sTemp2 As String In sTemp.Split(","c)
             If clbTop.FindStringExact(sTemp2) >= 0 Then clbTop.SetItemChecked(clbTop.FindStringExact(sTemp2), True)
         Next
         sTemp = GetSetting("IXVENOR", "Startup", "MiddleCategories", "Pants,Skirt (Short),Skirt (Long),Shorts")
-        For Each sTemp2 As String In sTemp.Split(CType(",", Char))
+        For Each sTemp2 As String In sTemp.Split(","c)
             If clbMiddle.FindStringExact(sTemp2) >= 0 Then clbMiddle.SetItemChecked(clbMiddle.FindStringExact(sTemp2), True)
         Next
         sTemp = GetSetting("IXVENOR", "Startup", "BottomCategories", "Shoes")
-        For Each sTemp2 As String In sTemp.Split(CType(",", Char))
+        For Each sTemp2 As String In sTemp.Split(","c)
             If clbBottom.FindStringExact(sTemp2) >= 0 Then clbBottom.SetItemChecked(clbBottom.FindStringExact(sTemp2), True)
         Next
     End Sub
@@ -544,7 +544,7 @@ Public Class frmGenOutfit
         ' Mid drops the leading comma. With no owner checked the result is "", and Split returns
         ' one empty element, not an empty array.
         sSelectedOwners = Mid(sSelectedOwners, 2)
-        GarrCheckedOwners = sSelectedOwners.Split(CType(",", Char))
+        GarrCheckedOwners = sSelectedOwners.Split(","c)
     End Sub
 
     Private Sub MenuItem1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
@@ -557,10 +557,8 @@ Public Class frmGenOutfit
         ' Marks are drawn on a new Bitmap built from the current image, and that bitmap then
         ' becomes the box's image.
         Dim myBitMap As New Bitmap(pbNew.Image)
-        Dim myGraphics As Graphics = Graphics.FromImage(CType(myBitMap, Image))
-        Dim bBlack As Brush
+        Dim myGraphics As Graphics = Graphics.FromImage(myBitMap)
         Dim sTempComma As String
-        Dim myPen As New System.Drawing.Pen(Color.White, 2)
 
         Dim sToolTipText As String = ""
         ' The top-left 32x32 corner is cleared to white before any marks are drawn. A second call
@@ -616,14 +614,12 @@ Public Class frmGenOutfit
             sTempComma = vbCrLf
         End If
         If (iMatchResult And 128) Then
-            Dim pointsT() As Point = New Point(2) {}
             myGraphics.FillRectangle(Brushes.Black, 8, 0, 8, 8)
             sToolTipText = sToolTipText & sTempComma & "Unstable-Black/White"
             sTempComma = vbCrLf
         End If
         myGraphics.Dispose()
-        myPen.Dispose()
-        pbNew.Image = CType(myBitMap, Image)
+        pbNew.Image = myBitMap
         ' A result with no bits set adds no marks and shows "No Match" above the garment details.
         If sToolTipText = "" Then sToolTipText = "No Match"
         TTips.SetToolTip(pbNew, sToolTipText & vbCrLf & sComment)
@@ -661,7 +657,7 @@ Public Class frmGenOutfit
         Friend Event evnWeatherChanged(ByVal sNewLocation As String)
 
         Friend Function GetXmlWeatherLocation(ByVal HTPlocation As String) As String
-            Dim sXMLlocation, mySetting As String
+            Dim sXMLlocation As String
             ' The feed address takes the 9 characters starting at position 34 of the browser
             ' address. It is saved so the next start passes it straight to GetXmlWeatherLocation2.
             sXMLlocation = "http://xml.weather.yahoo.com/forecastrss?p=" & Mid(HTPlocation, 34, 9) & "&u=f"
@@ -1103,7 +1099,6 @@ Public Class frmGenOutfit
         Dim drs2() As DataRow
         Dim mnuVerifyItem As garments.ColorSelectionBoxRow
         Dim sLocalOwner As String = "None"
-        Dim ChildOwner As MenuItem
         Dim ownrowz() As garments.OwnersRow
         ownrowz = CType(GobjGarments.Owners.Select("Checked = 'T'"), garments.OwnersRow())
         If ownrowz.Length > 0 Then sLocalOwner = ownrowz(0).Owner
