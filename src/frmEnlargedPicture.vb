@@ -112,15 +112,15 @@ Public Class frmEnlargedPicture
     End Sub
 
     Private Sub pbEnlargedPicture_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbEnlargedPicture.MouseDown
-        Dim bShiftDown As Boolean = False
+        Dim bSpaceDown As Boolean = False
         ' &H20 is the space bar virtual key and &H8000 is the key-down bit, which gives the
         ' SpaceBar plus Left alternative for a calibration region.
-        bShiftDown = (GetAsyncKeyState(&H20) And &H8000)
+        bSpaceDown = (GetAsyncKeyState(&H20) And &H8000)
         Try
             ' A press without a drag leaves no size from an earlier drag.
             selectWidth = 0
             selectHeight = 0
-            If e.Button = MouseButtons.Middle Or (e.Button = MouseButtons.Left And bShiftDown) Then
+            If e.Button = MouseButtons.Middle Or (e.Button = MouseButtons.Left And bSpaceDown) Then
 
                 selectX = e.X
                 selectY = e.Y
@@ -159,17 +159,18 @@ Public Class frmEnlargedPicture
         Dim selectBoxType As String
         Dim drGarments() As garments.garmentRow
 
-        Dim savedNewHeight As Long
-        Dim savedNewWidth As Long
+        Dim regionY As Long
+        Dim regionX As Long
         Dim newHeight As Long
         Dim newWidth As Long
         Dim rheight As Double
         Dim rwidth As Double
         Dim ratio As Double
-        Dim stackCount As Integer
+        Dim regionHeight As Integer
+        Dim regionWidth As Integer
 
-        Dim bShiftDown As Boolean = False
-        bShiftDown = (GetAsyncKeyState(&H20) And &H8000)
+        Dim bSpaceDown As Boolean = False
+        bSpaceDown = (GetAsyncKeyState(&H20) And &H8000)
 
         Try
             Me.Cursor = Cursors.Default
@@ -182,7 +183,7 @@ Public Class frmEnlargedPicture
 
             ' Button tests must match those in MouseDown, or a box would be stored under a
             ' different type than the pen it was drawn with.
-            If e.Button = MouseButtons.Middle Or (e.Button = MouseButtons.Left And bShiftDown) Then
+            If e.Button = MouseButtons.Middle Or (e.Button = MouseButtons.Left And bSpaceDown) Then
                 selectBoxType = "C"
             ElseIf e.Button = MouseButtons.Right Then
                 selectBoxType = "S"
@@ -202,20 +203,20 @@ Public Class frmEnlargedPicture
 
             ' Divides by the fit ratio to turn picture box coordinates into image pixels, e.g.
             ' ratio 0.5 and selectX 100 gives 200.
-            savedNewWidth = CInt(selectX / ratio)
-            savedNewHeight = CInt(selectY / ratio)
+            regionX = CInt(selectX / ratio)
+            regionY = CInt(selectY / ratio)
 
-            stackCount = CInt(selectHeight / ratio)
-            newWidth = CInt(selectWidth / ratio)
+            regionHeight = CInt(selectHeight / ratio)
+            regionWidth = CInt(selectWidth / ratio)
 
             ' Only drags down and to the right give positive sizes, so clicks and upward or
             ' leftward drags store no region.
-            If stackCount > 0 And newWidth > 0 Then
+            If regionHeight > 0 And regionWidth > 0 Then
                 'Get Parent Garment
                 drGarments = CType(GobjGarments.garment.Select("id = '" & GCurrentGarmentId & "'"), garments.garmentRow())
                 ' If no garment row matches GCurrentGarmentId, drGarments(0) throws and the Catch
                 ' below shows the message.
-                GobjGarments.ColorSelectionBox.AddColorSelectionBoxRow(savedNewWidth, savedNewHeight, newWidth, stackCount, selectBoxType, drGarments(0))
+                GobjGarments.ColorSelectionBox.AddColorSelectionBoxRow(regionX, regionY, regionWidth, regionHeight, selectBoxType, drGarments(0))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, " Error", MessageBoxButtons.OK, MessageBoxIcon.Error)

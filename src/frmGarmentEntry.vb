@@ -288,7 +288,7 @@ Public Class frmGarmentEntry
     Private Sub UpdateColors()
         Dim foundRows() As garments.PrimaryColorsRow
         Dim counter As Integer
-        Dim tmptmp() As garments.SecondaryColorsRow
+        Dim foundSecondaryRows() As garments.SecondaryColorsRow
         Dim tmpControl As Label
         Dim tmpint As Integer
 
@@ -315,12 +315,12 @@ Public Class frmGarmentEntry
                 counter += 1
             End If
         Next
-        tmptmp = CType(GobjGarments.SecondaryColors.Select("Garmentid = '" & GCurrentGarmentId & "'"), garments.SecondaryColorsRow())
+        foundSecondaryRows = CType(GobjGarments.SecondaryColors.Select("Garmentid = '" & GCurrentGarmentId & "'"), garments.SecondaryColorsRow())
 
         counter = 0
         For Each tmpControl In Me.grSecondaryColors.Controls
             Try
-                tmpint = CInt(Val("&H" & tmptmp(counter).Color))
+                tmpint = CInt(Val("&H" & foundSecondaryRows(counter).Color))
                 tmpControl.Visible = True
             Catch
                 tmpControl.Visible = False

@@ -55,8 +55,8 @@ Public Class frmGenOutfit
         LoadPictures3()
     End Sub
     Private Sub frmGenOutfit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim speshScreen As New Fash_N_FriendSplashScreen
-        speshScreen.Show()
+        Dim splashScreen As New Fash_N_FriendSplashScreen
+        splashScreen.Show()
         ' A database path on the command line takes precedence over the saved one.
         If System.Environment.GetCommandLineArgs.Length > 1 _
         Then gDataBaseName = System.Environment.GetCommandLineArgs(1) _
@@ -90,8 +90,8 @@ Public Class frmGenOutfit
         AddOwnersToWeatherPrefMenu()
         AddOwnersTomnuWeatherPrefs()
         SetUpCategories()
-        speshScreen.Hide()
-        speshScreen = Nothing
+        splashScreen.Hide()
+        splashScreen = Nothing
         GC.Collect()
     End Sub
     ''' <summary>
@@ -139,7 +139,7 @@ Public Class frmGenOutfit
 
     End Sub
 
-    Private Sub pShoes_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pBottom.Paint
+    Private Sub pBottom_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pBottom.Paint
 
     End Sub
 
@@ -372,7 +372,7 @@ Public Class frmGenOutfit
         ' Both arrays are sized to the row's current control count. Every control is expected to
         ' be a PictureBox whose Tag is an existing garment ID, because drs(0) and the PictureBox
         ' cast are used without checks.
-        Dim myIntArray(pan.Controls.Count - 1) As mGlobal.struPictureInfo
+        Dim myPictureInfos(pan.Controls.Count - 1) As mGlobal.struPictureInfo
         Dim mySortStringArray(pan.Controls.Count - 1) As String
         Dim ctl As Control
         Dim matchresult As Integer
@@ -382,7 +382,7 @@ Public Class frmGenOutfit
             ctl.Visible = False
             matchresult = gNewMatch(id, CType(ctl.Tag, String))
             drs = CType(GobjGarments.garment.Select("ID = '" & ctl.Tag & "'"), garments.garmentRow())
-            myIntArray(intCount).LastWorn = CType(drs(0)("LastWorn"), Date)
+            myPictureInfos(intCount).LastWorn = CType(drs(0)("LastWorn"), Date)
             ' Only a result of exactly 128 goes into the middle group. 128 combined with any other
             ' bit is greater than 0 and not 128, so it sorts with the other matches in group "0".
             If matchresult = 128 Then
@@ -392,8 +392,8 @@ Public Class frmGenOutfit
             Else
                 mySortStringArray(intCount) = "2" & Format(drs(0)("LastWorn"), "yyyyMMdd")
             End If
-            myIntArray(intCount).MatchResult = matchresult
-            myIntArray(intCount).pb = CType(ctl, PictureBox)
+            myPictureInfos(intCount).MatchResult = matchresult
+            myPictureInfos(intCount).pb = CType(ctl, PictureBox)
             Me.DrawIcon(CType(ctl, PictureBox), matchresult, TTips, "ID: " & drs(0).id _
                                    & vbCrLf & drs(0).category _
                                    & vbCrLf & drs(0).pattern _
@@ -404,15 +404,15 @@ Public Class frmGenOutfit
         ' followed by LastWorn as yyyyMMdd, so groups come first and, within a group, the least
         ' recently worn comes first. For example, a result of 4 gives a key starting "0", exactly
         ' 128 gives "1", and 0 gives "2".
-        Array.Sort(mySortStringArray, myIntArray)
+        Array.Sort(mySortStringArray, myPictureInfos)
         Dim myLeft As Integer = 5
         ' Placement starts at 5 px, not 0 as in OrderedLoadPicturesPanel, and uses each box's own
         ' width plus a 5 px gap. Boxes were hidden in the first loop so the reorder is not drawn
         ' piecemeal.
         For intCount = 0 To pan.Controls.Count - 1
-            myIntArray(intCount).pb.Left = myLeft
-            myLeft = myLeft + myIntArray(intCount).pb.Width + 5
-            myIntArray(intCount).pb.Visible = True
+            myPictureInfos(intCount).pb.Left = myLeft
+            myLeft = myLeft + myPictureInfos(intCount).pb.Width + 5
+            myPictureInfos(intCount).pb.Visible = True
         Next
         GC.Collect()
     End Sub
@@ -624,7 +624,7 @@ Public Class frmGenOutfit
         If sToolTipText = "" Then sToolTipText = "No Match"
         TTips.SetToolTip(pbNew, sToolTipText & vbCrLf & sComment)
     End Sub
-    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuOptions.Click
+    Private Sub MnuOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuOptions.Click
         Me.OrderedLoadPicturesPanel(Me.clbTop, pTop, AddressOf pbTopClick, TopPictureToolTips)
     End Sub
 
@@ -690,10 +690,10 @@ Public Class frmGenOutfit
         Dim rssdataset As New DataSet()
         Dim ForcastDays() As DataRow
         ' The target address is copied from the shared field before the request starts.
-        Dim sWeatherXLmlLocation As String = gXMLweatherLocation
+        Dim sWeatherXmlLocation As String = gXMLweatherLocation
         Dim strForcast As String
         Try
-            Dim request As System.Net.HttpWebRequest = System.Net.WebRequest.Create(sWeatherXLmlLocation)
+            Dim request As System.Net.HttpWebRequest = System.Net.WebRequest.Create(sWeatherXmlLocation)
             Dim response As System.Net.HttpWebResponse = request.GetResponse
             Dim sr As New System.IO.StreamReader(response.GetResponseStream)
             rssdataset.ReadXml(sr)
@@ -1021,7 +1021,7 @@ Public Class frmGenOutfit
         Dim drs() As garments.garmentRow
         Dim drsImported() As garments.garmentRow
         Dim drs2() As DataRow
-        Dim mnuVerifyItem As garments.ColorSelectionBoxRow
+        Dim ImportedSelectionBox As garments.ColorSelectionBoxRow
         Dim sLocalOwner As String = "None"
         Dim chldmnuItem As MenuItem
         For Each chldmnuItem In mnuChooseOwners.MenuItems
@@ -1052,15 +1052,15 @@ Public Class frmGenOutfit
                             ' Colour boxes are copied to new rows under the new garment ID,
                             ' because the imported rows carry the old ID.
                             For myCounter = 0 To drs2.Length - 1
-                                mnuVerifyItem = CType(drs2(myCounter), garments.ColorSelectionBoxRow)
-                                Dim NewVerifyItem As garments.ColorSelectionBoxRow = CType(GobjGarments.ColorSelectionBox.NewRow(), garments.ColorSelectionBoxRow)
-                                NewVerifyItem.GarmentId = CStr(id)
-                                NewVerifyItem.Top = mnuVerifyItem.Top
-                                NewVerifyItem.Left = mnuVerifyItem.Left
-                                NewVerifyItem.Heighth = mnuVerifyItem.Heighth
-                                NewVerifyItem.Type = mnuVerifyItem.Type
-                                NewVerifyItem.Width = mnuVerifyItem.Width
-                                GobjGarments.ColorSelectionBox.AddColorSelectionBoxRow(NewVerifyItem)
+                                ImportedSelectionBox = CType(drs2(myCounter), garments.ColorSelectionBoxRow)
+                                Dim NewSelectionBox As garments.ColorSelectionBoxRow = CType(GobjGarments.ColorSelectionBox.NewRow(), garments.ColorSelectionBoxRow)
+                                NewSelectionBox.GarmentId = CStr(id)
+                                NewSelectionBox.Top = ImportedSelectionBox.Top
+                                NewSelectionBox.Left = ImportedSelectionBox.Left
+                                NewSelectionBox.Heighth = ImportedSelectionBox.Heighth
+                                NewSelectionBox.Type = ImportedSelectionBox.Type
+                                NewSelectionBox.Width = ImportedSelectionBox.Width
+                                GobjGarments.ColorSelectionBox.AddColorSelectionBoxRow(NewSelectionBox)
                             Next
                         End With
                         gEvaluateColors(True, CType(Bitmap.FromFile(drsImported(0).pictureLocation), Bitmap), True, id.ToString)
@@ -1097,12 +1097,12 @@ Public Class frmGenOutfit
         Dim drs() As garments.garmentRow
         Dim drsImported() As garments.garmentRow
         Dim drs2() As DataRow
-        Dim mnuVerifyItem As garments.ColorSelectionBoxRow
+        Dim ImportedSelectionBox As garments.ColorSelectionBoxRow
         Dim sLocalOwner As String = "None"
-        Dim ownrowz() As garments.OwnersRow
-        ownrowz = CType(GobjGarments.Owners.Select("Checked = 'T'"), garments.OwnersRow())
-        If ownrowz.Length > 0 Then sLocalOwner = ownrowz(0).Owner
-        ownrowz = Nothing
+        Dim ownerRows() As garments.OwnersRow
+        ownerRows = CType(GobjGarments.Owners.Select("Checked = 'T'"), garments.OwnersRow())
+        If ownerRows.Length > 0 Then sLocalOwner = ownerRows(0).Owner
+        ownerRows = Nothing
 
         Dim intNewId As Integer = findMaxId()
         Dim intStartingNewId As Integer = intNewId + 1
@@ -1121,15 +1121,15 @@ Public Class frmGenOutfit
                     ' Need to move the color information!
                     drs2 = MyGarmentsLocal.ColorSelectionBox.Select("GarmentId = '" & .id & "'")
                     For myCounter = 0 To drs2.Length - 1
-                        mnuVerifyItem = CType(drs2(myCounter), garments.ColorSelectionBoxRow)
-                        Dim NewVerifyItem As garments.ColorSelectionBoxRow = CType(GobjGarments.ColorSelectionBox.NewRow(), garments.ColorSelectionBoxRow)
-                        NewVerifyItem.GarmentId = CStr(id)
-                        NewVerifyItem.Top = mnuVerifyItem.Top
-                        NewVerifyItem.Left = mnuVerifyItem.Left
-                        NewVerifyItem.Heighth = mnuVerifyItem.Heighth
-                        NewVerifyItem.Type = mnuVerifyItem.Type
-                        NewVerifyItem.Width = mnuVerifyItem.Width
-                        GobjGarments.ColorSelectionBox.AddColorSelectionBoxRow(NewVerifyItem)
+                        ImportedSelectionBox = CType(drs2(myCounter), garments.ColorSelectionBoxRow)
+                        Dim NewSelectionBox As garments.ColorSelectionBoxRow = CType(GobjGarments.ColorSelectionBox.NewRow(), garments.ColorSelectionBoxRow)
+                        NewSelectionBox.GarmentId = CStr(id)
+                        NewSelectionBox.Top = ImportedSelectionBox.Top
+                        NewSelectionBox.Left = ImportedSelectionBox.Left
+                        NewSelectionBox.Heighth = ImportedSelectionBox.Heighth
+                        NewSelectionBox.Type = ImportedSelectionBox.Type
+                        NewSelectionBox.Width = ImportedSelectionBox.Width
+                        GobjGarments.ColorSelectionBox.AddColorSelectionBoxRow(NewSelectionBox)
                     Next
                 End With
                 gEvaluateColors(True, CType(Bitmap.FromFile(drsImported(0).pictureLocation), Bitmap), True, id.ToString)
@@ -1153,12 +1153,12 @@ Public Class frmGenOutfit
         Dim drs() As garments.garmentRow
         Dim drsImported() As garments.garmentRow
         Dim drs2() As DataRow
-        Dim mnuVerifyItem As garments.ColorSelectionBoxRow
+        Dim ImportedSelectionBox As garments.ColorSelectionBoxRow
         Dim sLocalOwner As String = "None"
-        Dim ownrowz() As garments.OwnersRow
-        ownrowz = CType(GobjGarments.Owners.Select("Checked = 'T'"), garments.OwnersRow())
-        If ownrowz.Length > 0 Then sLocalOwner = ownrowz(0).Owner
-        ownrowz = Nothing
+        Dim ownerRows() As garments.OwnersRow
+        ownerRows = CType(GobjGarments.Owners.Select("Checked = 'T'"), garments.OwnersRow())
+        If ownerRows.Length > 0 Then sLocalOwner = ownerRows(0).Owner
+        ownerRows = Nothing
         Dim intNewId As Integer = findMaxId()
         Dim intStartingNewId As Integer = intNewId + 1
         FBDProcessDir.ShowNewFolderButton = False
@@ -1187,15 +1187,15 @@ Public Class frmGenOutfit
                                 ' Need to move the color information!
                                 drs2 = MyGarmentsLocal.ColorSelectionBox.Select("GarmentId = '" & .id & "'")
                                 For myCounter = 0 To drs2.Length - 1
-                                    mnuVerifyItem = CType(drs2(myCounter), garments.ColorSelectionBoxRow)
-                                    Dim NewVerifyItem As garments.ColorSelectionBoxRow = CType(GobjGarments.ColorSelectionBox.NewRow(), garments.ColorSelectionBoxRow)
-                                    NewVerifyItem.GarmentId = CStr(id)
-                                    NewVerifyItem.Top = mnuVerifyItem.Top
-                                    NewVerifyItem.Left = mnuVerifyItem.Left
-                                    NewVerifyItem.Heighth = mnuVerifyItem.Heighth
-                                    NewVerifyItem.Type = mnuVerifyItem.Type
-                                    NewVerifyItem.Width = mnuVerifyItem.Width
-                                    GobjGarments.ColorSelectionBox.AddColorSelectionBoxRow(NewVerifyItem)
+                                    ImportedSelectionBox = CType(drs2(myCounter), garments.ColorSelectionBoxRow)
+                                    Dim NewSelectionBox As garments.ColorSelectionBoxRow = CType(GobjGarments.ColorSelectionBox.NewRow(), garments.ColorSelectionBoxRow)
+                                    NewSelectionBox.GarmentId = CStr(id)
+                                    NewSelectionBox.Top = ImportedSelectionBox.Top
+                                    NewSelectionBox.Left = ImportedSelectionBox.Left
+                                    NewSelectionBox.Heighth = ImportedSelectionBox.Heighth
+                                    NewSelectionBox.Type = ImportedSelectionBox.Type
+                                    NewSelectionBox.Width = ImportedSelectionBox.Width
+                                    GobjGarments.ColorSelectionBox.AddColorSelectionBoxRow(NewSelectionBox)
                                 Next
                             End With
                             gEvaluateColors(True, CType(Bitmap.FromFile(FBDProcessDir.SelectedPath & IO.Path.DirectorySeparatorChar & sFileName), Bitmap), True, id.ToString)
